@@ -191,17 +191,19 @@ Public Class DateisystemFunktionen
         End If
         If Not blnAbbruch Then
             Try
+                ' The whole source file is read into memory before the archive is created, so a
+                ' missing or unreadable source leaves an existing archive untouched. An empty file
+                ' gives a zero-length array and an empty entry. Files longer than Integer.MaxValue
+                ' bytes make CInt throw, and the Catch below reports it; Using closes the file.
+                Dim abyBufferData() As Byte
+                Using strmMyFileStream As FileStream = File.OpenRead(Quelldatei)
+                    ReDim abyBufferData(CInt(strmMyFileStream.Length) - 1)
+                    strmMyFileStream.Read(abyBufferData, 0, abyBufferData.Length)
+                End Using
                 Dim zipDatstrm As New ZipOutputStream(File.Create(ZipDatei))
                 With zipDatstrm
                     'Festlegen der Deflater-Einstellungen; 5 ist das Optimum zwischen Zeit und Rechenaufwand
                     .SetLevel(5)
-                    Dim strmMyFileStream As FileStream = File.OpenRead(Quelldatei)
-                    ' The whole source file is read into memory. An empty file gives a zero-length
-                    ' array and an empty entry. Files longer than Integer.MaxValue bytes make CInt
-                    ' throw, and the Catch below reports it.
-                    Dim abyBufferData(CInt(strmMyFileStream.Length) - 1) As Byte
-                    strmMyFileStream.Read(abyBufferData, 0, abyBufferData.Length)
-                    strmMyFileStream.Close()
                     Dim zifZipInfo As New FileInfo(Quelldatei)
                     ' Only the file name is stored, without folders, so the archive holds one
                     ' entry at its root.

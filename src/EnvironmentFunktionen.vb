@@ -80,8 +80,11 @@ Public Class EnvironmentFunktionen
         ' becomes REG_SZ and an Integer becomes REG_DWORD. Access errors throw instead of
         ' returning False.
         My.Computer.Registry.SetValue(Schlüsselname, Wertname, Wert)
-        ' Success is judged by reading the value back and comparing it with Wert.
-        Return (My.Computer.Registry.GetValue(Schlüsselname, Wertname, "") = Wert)
+        ' Success is judged by reading the value back and comparing it with Wert; arrays
+        ' (REG_BINARY, REG_MULTI_SZ) element by element.
+        Dim objGelesen As Object = My.Computer.Registry.GetValue(Schlüsselname, Wertname, "")
+        If TypeOf Wert Is Array Then Return TypeOf objGelesen Is Array AndAlso CType(objGelesen, Array).Cast(Of Object)().SequenceEqual(CType(Wert, Array).Cast(Of Object)())
+        Return (objGelesen = Wert)
     End Function
 
     ''' <summary>

@@ -96,8 +96,9 @@ Public Class DateisystemFunktionenTests
         Assert.True(_datFunktionen.DateiKomprimieren(strQuelle, strZip))
         Assert.Equal(1, CInt(New ICSharpCode.SharpZipLib.Zip.ZipFile(strZip).Count))
 
-        ' Fehler, hier eine fehlende Quelldatei, meldet eine MessageBox.
+        ' Fehler, hier eine fehlende Quelldatei, meldet eine MessageBox und lassen die vorhandene ZIP-Datei unverändert.
         Beantworten("OK")
-        Assert.False(_datFunktionen.DateiKomprimieren(Path.Combine(_strOrdner, "fehlt.txt"), Path.Combine(_strOrdner, "fehlt.zip")))
+        Assert.False(_datFunktionen.DateiKomprimieren(Path.Combine(_strOrdner, "fehlt.txt"), strZip, False))
+        Assert.Equal(1, CInt(New ICSharpCode.SharpZipLib.Zip.ZipFile(strZip).Count))
     End Sub
 End Class

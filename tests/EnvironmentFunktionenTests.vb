@@ -7,6 +7,8 @@ Public Class EnvironmentFunktionenTests
         Assert.True(_envFunktionen.RegistryWertSchreiben(strSchlüssel, "Farbe", "blau"))
         Assert.Equal("blau", _envFunktionen.RegistryWertLesen(strSchlüssel, "Farbe", "rot"))
         Assert.Equal("rot", _envFunktionen.RegistryWertLesen(strSchlüssel, "Fehlt", "rot"))
+        Assert.True(_envFunktionen.RegistryWertSchreiben(strSchlüssel, "Bytes", New Byte() {1, 2, 3}))
+        Assert.True(_envFunktionen.RegistryWertSchreiben(strSchlüssel, "Zeilen", New String() {"eins", "zwei"}))
     End Sub
 
     <Fact>
