@@ -140,7 +140,7 @@ Public Class DateisystemFunktionen
     ''' <include file="doc\HowTo.xml" path="HowTo/Programm_starten"/>
     Function ProgrammStarten(ByVal ProgrammPfadname As String, Optional ByVal DateiPfadname As String = "", Optional ByVal Warten As Boolean = False) As Boolean
         Dim stiStart As New ProcessStartInfo
-        Dim pPrzss As New Process
+        Dim prcProzess As New Process
         Dim blnErgebnis As Boolean = True
 
         With stiStart
@@ -159,10 +159,10 @@ Public Class DateisystemFunktionen
             If DateiPfadname <> Nothing Then .Arguments = DateiPfadname
         End With
         Try
-            pPrzss = Process.Start(stiStart)
+            prcProzess = Process.Start(stiStart)
             ' With Warten the call blocks until the started program exits. A start failure
             ' anywhere in the Try gives False.
-            If Warten Then pPrzss.WaitForExit()
+            If Warten Then prcProzess.WaitForExit()
         Catch e As Exception
             blnErgebnis = False
         End Try
@@ -196,20 +196,20 @@ Public Class DateisystemFunktionen
                 ' gives a zero-length array and an empty entry. Files longer than Integer.MaxValue
                 ' bytes make CInt throw, and the Catch below reports it; Using closes the file.
                 Dim abyBufferData() As Byte
-                Using strmMyFileStream As FileStream = File.OpenRead(Quelldatei)
-                    ReDim abyBufferData(CInt(strmMyFileStream.Length) - 1)
-                    strmMyFileStream.Read(abyBufferData, 0, abyBufferData.Length)
+                Using strmQuelldatei As FileStream = File.OpenRead(Quelldatei)
+                    ReDim abyBufferData(CInt(strmQuelldatei.Length) - 1)
+                    strmQuelldatei.Read(abyBufferData, 0, abyBufferData.Length)
                 End Using
-                Dim zipDatstrm As New ZipOutputStream(File.Create(ZipDatei))
-                With zipDatstrm
+                Dim zipDatenstrom As New ZipOutputStream(File.Create(ZipDatei))
+                With zipDatenstrom
                     'Festlegen der Deflater-Einstellungen; 5 ist das Optimum zwischen Zeit und Rechenaufwand
                     .SetLevel(5)
-                    Dim zifZipInfo As New FileInfo(Quelldatei)
+                    Dim fiQuelldatei As New FileInfo(Quelldatei)
                     ' Only the file name is stored, without folders, so the archive holds one
                     ' entry at its root.
-                    Dim zipdatFile As New ZipEntry(zifZipInfo.Name)
-                    With zipDatstrm
-                        .PutNextEntry(zipdatFile)
+                    Dim zipEintrag As New ZipEntry(fiQuelldatei.Name)
+                    With zipDatenstrom
+                        .PutNextEntry(zipEintrag)
                         .Write(abyBufferData, 0, abyBufferData.Length)
                         ' Finish writes the ZIP central directory. Close then also closes the file
                         ' opened by File.Create.
