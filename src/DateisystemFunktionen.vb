@@ -140,7 +140,7 @@ Public Class DateisystemFunktionen
     ''' <include file="doc\HowTo.xml" path="HowTo/Programm_starten"/>
     Function ProgrammStarten(ByVal ProgrammPfadname As String, Optional ByVal DateiPfadname As String = "", Optional ByVal Warten As Boolean = False) As Boolean
         Dim stiStart As New ProcessStartInfo
-        Dim prcProzess As New Process
+        Dim prcProzess As Process
         Dim blnErgebnis As Boolean = True
 
         With stiStart
@@ -152,7 +152,7 @@ Public Class DateisystemFunktionen
             .WindowStyle = ProcessWindowStyle.Normal
             ' The child starts in the caller's current directory as it is at call time. That
             ' directory is not the program's folder, and file dialogs can change it.
-            .WorkingDirectory = CurDir.ToString
+            .WorkingDirectory = CurDir()
             ' The string is passed unchanged as the command line. A path with spaces must already
             ' be quoted by the caller. Both "" and Nothing count as empty here, so no argument is
             ' passed.
@@ -183,8 +183,7 @@ Public Class DateisystemFunktionen
         Dim blnAbbruch As Boolean = False, blnErgebnis As Boolean = False
         ' The user is only asked when the file exists and WarnenWennVorhanden is True. Otherwise
         ' File.Create overwrites an existing archive without asking.
-        Dim intDateiexistiert As Integer = If(File.Exists(ZipDatei) AndAlso WarnenWennVorhanden, 1, 0)
-        If intDateiexistiert Then
+        If File.Exists(ZipDatei) AndAlso WarnenWennVorhanden Then
             ' Only Yes continues, and the default button is No. No, Cancel or closing the box
             ' skips compression, and the function returns False.
             If MessageBox.Show("Die Datei " & ZipDatei & " existiert bereits." & ControlChars.Cr & "Möchten Sie sie überschreiben?", GlobaleDeklarationen.APPNAME, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then blnAbbruch = True
@@ -208,14 +207,12 @@ Public Class DateisystemFunktionen
                     ' Only the file name is stored, without folders, so the archive holds one
                     ' entry at its root.
                     Dim zipEintrag As New ZipEntry(fiQuelldatei.Name)
-                    With zipDatenstrom
-                        .PutNextEntry(zipEintrag)
-                        .Write(abyBufferData, 0, abyBufferData.Length)
-                        ' Finish writes the ZIP central directory. Close then also closes the file
-                        ' opened by File.Create.
-                        .Finish()
-                        .Close()
-                    End With
+                    .PutNextEntry(zipEintrag)
+                    .Write(abyBufferData, 0, abyBufferData.Length)
+                    ' Finish writes the ZIP central directory. Close then also closes the file
+                    ' opened by File.Create.
+                    .Finish()
+                    .Close()
                     blnErgebnis = True
                 End With
             Catch e As Exception

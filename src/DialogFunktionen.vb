@@ -45,7 +45,7 @@ Public Class DialogFunktionen
             .SelectedPath = GewählterOrdner
             .Description = Meldetext
             ' Cancel leaves the result "", so callers detect cancellation by an empty string.
-            If .ShowDialog() = DialogResult.OK Then strErgebnis = .SelectedPath.ToString
+            If .ShowDialog() = DialogResult.OK Then strErgebnis = .SelectedPath
         End With
         Return strErgebnis
     End Function
