@@ -132,7 +132,7 @@ Public Class DateisystemFunktionen
     ''' <summary>
     ''' Startet ein Programm und übergibt ggf. eine Datei an dasselbe.
     ''' </summary>
-    ''' <param name="ProgrammPfadname">Pfadname des zu startebden Programmes.</param>
+    ''' <param name="ProgrammPfadname">Pfadname des zu startenden Programmes.</param>
     ''' <param name="DateiPfadname">Pfadname der Datei, die an das Programm übergeben werden soll. Bleibt dieses Feld leer, wird auch keine Datei übergeben.</param>
     ''' <param name="Warten"><c>Warten = True</c> bewirkt, daß die Funktion solange wartet, bis das gestartete Programm beendet wird.</param>
     ''' <returns>Boolean True, wenn das Programm erfolgreich gestartet werden konnte.</returns>
@@ -170,9 +170,9 @@ Public Class DateisystemFunktionen
     End Function
 
     ''' <summary>
-    ''' Erzeugt eine ZIP-Datei im Format des Stored-Compessionmode (d. h. der reinen Deflate-Kompression)
-    ''' im Verzeichnis, das im Parameter ZipDatei angegeben wurde. Wenn ein relativer oder gar kein Wert übergeben wird,
-    ''' wird die Komprimierdatei im Anwendungsverzeichnis erstellt.
+    ''' Erzeugt eine ZIP-Datei mit Deflate-Kompression
+    ''' im Verzeichnis, das im Parameter ZipDatei angegeben wurde. Wenn ein relativer Pfad übergeben wird,
+    ''' wird die Komprimierdatei im aktuellen Verzeichnis erstellt.
     ''' </summary>
     ''' <param name="Quelldatei">Zu komprimierende Datei.</param>
     ''' <param name="ZipDatei">Dateiname der ZIP-Datei. Die Dateinamenerweiterung sollte ".ZIP" sein.</param>

@@ -76,7 +76,7 @@ Public Class OrdnerDialog
     ''' <summary>
     ''' Anzeigen des Standard-Windows-Ordnerdialogs.
     ''' </summary>
-    ''' <returns>Integrer, Returnwert des auszuwertenden Elementes</returns>
+    ''' <returns>Integer, Returnwert des auszuwertenden Elementes</returns>
     Function DialogAnzeigen() As Integer
         ' The DialogResult is returned as an Integer for COM clients: 1 means OK and 2 means
         ' Cancel.
