@@ -21,7 +21,7 @@ Public Class EnvironmentFunktionen
     End Sub
 
     ''' <summary>
-    ''' RegistryWertLesen. Liest einen Wert aus der Registrie mit dem angegebenen Namen aus, der unter dem spezifizierten Schlüssel liegt. Ist der Schlüssel oder der Wert nicht vorhanden
+    ''' RegistryWertLesen. Liest einen Wert aus der Registry mit dem angegebenen Namen aus, der unter dem spezifizierten Schlüssel liegt. Ist der Schlüssel oder der Wert nicht vorhanden
     ''' wird der angegebene Vorgabewert zurückgegeben.
     ''' </summary>
     ''' <param name="Schlüsselname">Bezeichnender String des Schlüssels, der bearbeitet werden soll.</param>
@@ -90,7 +90,7 @@ Public Class EnvironmentFunktionen
     ''' <summary>
     ''' Systemordner aus der Umgebungsvariable ermitteln und zurückgeben.
     ''' </summary>
-    ''' <param name="OrdnerBezeichnung">System.Environment.SpecialFolder enthält eine Auflistung von Ordnernamen, anhand derer derSystemordnerpfad gebildet wird.</param>
+    ''' <param name="OrdnerBezeichnung">System.Environment.SpecialFolder enthält eine Auflistung von Ordnernamen, anhand derer der Systemordnerpfad gebildet wird.</param>
     ''' <returns>String enthält den Pfadnamen entsprechend der Angabe im Parameter.</returns>
     ''' <remarks>Die ganzzahligen Werte sind vom Typ Int32.</remarks>
     Function SystemordnerPfadErmitteln(ByVal OrdnerBezeichnung As SystemOrdner) As String
@@ -100,7 +100,7 @@ Public Class EnvironmentFunktionen
     End Function
 
     ''' <summary>
-    ''' Liefert die Computerinfo. gemäß des Bezeichners im Parameter zurück.
+    ''' Liefert die Computerinfo gemäß des Bezeichners im Parameter zurück.
     ''' </summary>
     ''' <param name="InfoBezeichner">Enthält den zur zurückgebenden Info zugeordneten Info Wert.</param>
     ''' <returns>Wert, der der angegebenen Info entspricht.</returns>
